@@ -97,7 +97,7 @@ Public Class ctrlPWPrint
             If TypeOf Me.Source Is IQuaneVelProjectNode Then
                 Dim printDoc As String = ""
                 Dim typ As QuaneVelEnumUserinterfaceType = 0
-                ExtractPrintWindowId(Me.UiTypInfo, typ, printDoc)
+                ExtractPrintWindowId(Me.UiTypInfo, typ, printDoc:=printDoc)
                 Dim projnode As IQuaneVelProjectNode = DirectCast(Me.Source, IQuaneVelProjectNode)
                 Dim res As IAsyncResult = projnode.BeginGetPrintStream(clsGuid.GetGuid(False), typ, printDoc, AddressOf Me.GetPrintStream_Callback, projnode)
 
