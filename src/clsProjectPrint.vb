@@ -141,10 +141,9 @@ Public Class clsProjectPrint
                 ' icon path empty instead of stopping the print.
                 Try
                     Dim destination As String = Path.GetTempPath & "QuaneVelSTYLE_Icon" & b & ".ico"
-                    Dim fs As New FileStream(destination, FileMode.Create)
-                    childnode.CatalogueObject.Icon.Save(fs)
-
-                    fs.Close()
+                    Using fs As New FileStream(destination, FileMode.Create)
+                        childnode.CatalogueObject.Icon.Save(fs)
+                    End Using
 
                     backtag = NextString(destination, "file://")
 

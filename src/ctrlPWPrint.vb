@@ -206,8 +206,11 @@ Public Class ctrlPWPrint
                 ' The swap must wrap ExecWB exactly, because the browser reads header and footer
                 ' while the command runs.
                 Me.HandlePageSetupSettings(True, cmdID)
-                wwwPrint.ExecWB(cmdID, 0)
-                Me.HandlePageSetupSettings(False, cmdID)
+                Try
+                    wwwPrint.ExecWB(cmdID, 0)
+                Finally
+                    Me.HandlePageSetupSettings(False, cmdID)
+                End Try
             End If
 
             PWDebug.TraceOut(Nothing)
