@@ -10,7 +10,7 @@ Imports PWUtil5.clsStringUtil
 Imports PWUtil5.clsFile
 Public Class clsProjectPrint
     Shared m_strPrintTemplate As String
-    Shared m_strDocmentationTemplate As String
+    Shared m_strDocumentationTemplate As String
     Shared m_strDocumentationDrivertypeTemplate As String
 
     ''' <summary>
@@ -30,12 +30,12 @@ Public Class clsProjectPrint
 
     Public Shared Function GetProjectPrintStream() As String
 
-        Dim obj As New clsXsl
+        Dim xsl As New clsXsl
         ' An unassigned String field compares equal to "" in VB, so each template is loaded once
         ' and then reused for the life of the process.
-        If m_strPrintTemplate = "" Then m_strPrintTemplate = obj.LoadXmlFile("PWDocNode.xml", True, True)
-        If m_strDocmentationTemplate = "" Then m_strDocmentationTemplate = obj.LoadXmlFile("PWDocNodes.xml", True, True)
-        If m_strDocumentationDrivertypeTemplate = "" Then m_strDocumentationDrivertypeTemplate = obj.LoadXmlFile("PWDocNodeDTMDoc.xml", True, True)
+        If m_strPrintTemplate = "" Then m_strPrintTemplate = xsl.LoadXmlFile("PWDocNode.xml", True, True)
+        If m_strDocumentationTemplate = "" Then m_strDocumentationTemplate = xsl.LoadXmlFile("PWDocNodes.xml", True, True)
+        If m_strDocumentationDrivertypeTemplate = "" Then m_strDocumentationDrivertypeTemplate = xsl.LoadXmlFile("PWDocNodeDTMDoc.xml", True, True)
 
 
         'IN eine collection sortieren zum drucken 
@@ -53,7 +53,7 @@ Public Class clsProjectPrint
        
 
         Dim strPrintNodes As String = ""
-        Dim t As String
+        Dim strDocumentation As String
         Dim output As String = m_strPrintTemplate
 
 
@@ -76,7 +76,7 @@ Public Class clsProjectPrint
         ' A VB Collection is 1-based. The index b also names the temp icon file, so each row has
         ' its own file, and the next print overwrites it.
         For b As Integer = 1 To xml_projectCollection.Count
-            Dim backtag As String = ""
+            Dim iconPath As String = ""
             Dim childnode As IQuaneVelProjectNode = CType(xml_projectCollection.Item(b), IQuaneVelProjectNode)
             If childnode.Visible = True Then
 
@@ -102,8 +102,8 @@ Public Class clsProjectPrint
                 'get Fullpath
                 '***********************************************************************************************************************************************
                 Dim pc As IQuaneVelProjectNode = childnode
-                Dim inserttemplate As String = ""
-                Dim v As Integer = 0
+                Dim fullPath As String = ""
+                Dim depth As Integer = 0
 
                 ' Walks only the first parent of each node up to a root and counts visible nodes,
                 ' the node itself included. For example, a visible device under a visible channel
@@ -111,11 +111,11 @@ Public Class clsProjectPrint
                 ' are left out of both the path and the depth.
                 While Not pc Is Nothing
                     If pc.Visible = True Then
-                        v += 1
-                        If inserttemplate <> "" Then
-                            inserttemplate = "/" + inserttemplate
+                        depth += 1
+                        If fullPath <> "" Then
+                            fullPath = "/" + fullPath
                         End If
-                        inserttemplate = pc.Caption + inserttemplate
+                        fullPath = pc.Caption + fullPath
                     End If
                     If pc.Parents.Count > 0 Then
                         pc = pc.Parents(0)
@@ -126,9 +126,9 @@ Public Class clsProjectPrint
                 
                 ' The path starts with HOST PC so that it lines up with the fixed host row at
                 ' depth 0.
-                inserttemplate = "HOST PC" + "/" + inserttemplate
+                fullPath = "HOST PC" + "/" + fullPath
                   
-                output = ResolveString(output, "$(FULLPATH)", AnsiToHtml(inserttemplate))
+                output = ResolveString(output, "$(FULLPATH)", AnsiToHtml(fullPath))
                 If Not childnode.CatalogueObject Is Nothing Then
                     output = ResolveString(output, "$(DEVICETYPE)", AnsiToHtml(childnode.CatalogueObject.Name))
                 Else
@@ -145,12 +145,12 @@ Public Class clsProjectPrint
                         childnode.CatalogueObject.Icon.Save(fs)
                     End Using
 
-                    backtag = NextString(destination, "file://")
+                    iconPath = NextString(destination, "file://")
 
-                    If backtag = "" Then backtag = destination
+                    If iconPath = "" Then iconPath = destination
 
-                    backtag = backtag.Replace("/", "\")
-                    output = ResolveString(output, "$(ICONPATH)", AnsiToHtml(backtag))
+                    iconPath = iconPath.Replace("/", "\")
+                    output = ResolveString(output, "$(ICONPATH)", AnsiToHtml(iconPath))
                 Catch ex As Exception
                     output = ResolveString(output, "$(ICONPATH)", "")
                 End Try
@@ -158,7 +158,7 @@ Public Class clsProjectPrint
                 'END Fullpath
                 '************************************************************************************************************************************************
 
-                output = ResolveString(output, "$(NODEDEPTH)", AnsiToHtml(CStr(v)))
+                output = ResolveString(output, "$(NODEDEPTH)", AnsiToHtml(CStr(depth)))
 
 
                 Dim dtmobject As String = ""
@@ -185,10 +185,10 @@ Public Class clsProjectPrint
         End If
 
 
-        t = ResolveString(m_strDocmentationTemplate, "$(DTMDOCNODES)", strPrintNodes)
-        t = ResolveString(t, "$(QuaneVelDocumentation)", FillString(clsShared.MainLanguage.GetString("Print", "QuaneVelDocumentation", "QuaneVel Projekt %sÜbersicht"), strProject))
+        strDocumentation = ResolveString(m_strDocumentationTemplate, "$(DTMDOCNODES)", strPrintNodes)
+        strDocumentation = ResolveString(strDocumentation, "$(QuaneVelDocumentation)", FillString(clsShared.MainLanguage.GetString("Print", "QuaneVelDocumentation", "QuaneVel Projekt %sÜbersicht"), strProject))
 
-        Return t
+        Return strDocumentation
 
     End Function
 
