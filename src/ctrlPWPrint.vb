@@ -55,7 +55,6 @@ Public Class ctrlPWPrint
 
                 If (typinfo.Length > 0) Then
                     uitypinfo = typinfo
-                Else
                 End If
             Catch ex As Exception
                 ' CInt throws on text that is not numeric, and that failure is what selects this
@@ -126,7 +125,6 @@ Public Class ctrlPWPrint
                         html = ""
                         PWDebug.ShowData(1, "XSL Transformer error: " & ex.Message)
                     End Try
-                Else
                 End If
 
                 useAsync = True
@@ -143,7 +141,7 @@ Public Class ctrlPWPrint
     End Sub
 
     Private Sub PrintHtmlData(ByVal htmldata As String, ByVal settingssupported As Boolean)
-        Static isSaveFinished As Boolean = False
+        Static isResourceCopied As Boolean = False
 
         Dim fn As String = clsFile.TempFile("") & ".html"
         btSettings.Enabled = settingssupported
@@ -160,29 +158,29 @@ Public Class ctrlPWPrint
 
         ' Template resources are copied beside the temp file only once per instance, because every
         ' temp file goes to the same folder.
-        If Not isSaveFinished Then
-            isSaveFinished = True
+        If Not isResourceCopied Then
+            isResourceCopied = True
 
             'Copy Xsl Ressources
-            Dim isCurFile As String
+            Dim curFile As String
             Dim filePath As String = clsFile.GetPath(fn)
 
 
             clsFile.AddDirSep(filePath)
 
-            isCurFile = Dir(clsShared.QuaneVelSystemInformation.XSLTemplatePath & "*.*", FileAttribute.Normal)
+            curFile = Dir(clsShared.QuaneVelSystemInformation.XSLTemplatePath & "*.*", FileAttribute.Normal)
 
             ' Dir() without arguments continues the listing started above, so no other Dir call
             ' may run inside this loop.
-            While (isCurFile <> "")
+            While (curFile <> "")
                 ' Files with an XSL extension are skipped in any letter case. All other files are
                 ' copied and tracked for deletion.
-                If (UCase(clsFile.GetExtension(isCurFile)) <> "XSL") Then
-                    clsFile.ExtFileCopy(clsShared.QuaneVelSystemInformation.XSLTemplatePath & isCurFile, filePath & isCurFile)
-                    m_TempFileList.Add(filePath & isCurFile)
+                If (UCase(clsFile.GetExtension(curFile)) <> "XSL") Then
+                    clsFile.ExtFileCopy(clsShared.QuaneVelSystemInformation.XSLTemplatePath & curFile, filePath & curFile)
+                    m_TempFileList.Add(filePath & curFile)
                 End If
 
-                isCurFile = Dir()
+                curFile = Dir()
             End While
         End If
 
@@ -287,15 +285,11 @@ Public Class ctrlPWPrint
                 If cmdID = SHDocVw.OLECMDID.OLECMDID_PAGESETUP Then
                     If (header <> clsRegistry.GetRegValue(regRoot, "Software\Microsoft\Internet Explorer\PageSetup", "", "header", "")) Then
                         userHeader = CStr(clsRegistry.GetRegValue(regRoot, "Software\Microsoft\Internet Explorer\PageSetup", "", "header", ""))
-                    Else
-
                     End If
 
                     If (footer <> clsRegistry.GetRegValue(regRoot, "Software\Microsoft\Internet Explorer\PageSetup", "", "footer", "")) Then
                         userFooter = CStr(clsRegistry.GetRegValue(regRoot, "Software\Microsoft\Internet Explorer\PageSetup", "", "footer", ""))
-                    Else
                     End If
-                Else
                 End If
 
                 If Not isNewEntry Then
@@ -305,7 +299,6 @@ Public Class ctrlPWPrint
                     clsRegistry.DeleteRegValue(regRoot, "Software\Microsoft\Internet Explorer\PageSetup", "", "header")
                     clsRegistry.DeleteRegValue(regRoot, "Software\Microsoft\Internet Explorer\PageSetup", "", "footer")
                 End If
-            Else
             End If
 
             PWDebug.TraceOut(Nothing)
@@ -368,7 +361,6 @@ Public Class ctrlPWPrint
             ' The caption depends on the source type: a print preview for a project node, a
             ' project printout otherwise.
             If TypeOf Me.Source Is IQuaneVelProjectNode Then
-                Dim printnode As IQuaneVelProjectNode = DirectCast(Me.Source, IQuaneVelProjectNode)
                 caption = m_Language.GetString("PrintPreview", "Druckansicht")
             Else
                 caption = m_Language.GetString("frmPrint", "Projekausdruck")
