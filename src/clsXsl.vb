@@ -10,14 +10,14 @@ Imports System.IO
 ''' </summary>
 Friend Class clsXsl
 
-	Private Structure XmlDictionary
+	Private Structure XslDictEntry
 		Dim placeholder As String '<-- placeholder
 		Dim deftext As String	'<-- default text
 	End Structure
 	''' <summary>
 	''' Slots 1 to 100 are usable; slot 0 is never filled or read.
 	''' </summary>
-	Private XslDict(100) As XmlDictionary
+	Private XslDict(100) As XslDictEntry
 	''' <summary>
 	''' After the constructor this is the index of the last filled slot, not a count of free slots.
 	''' </summary>
@@ -230,13 +230,13 @@ Friend Class clsXsl
 		If xslstream <> "" Then
 			Try
 				Dim translate As New XslCompiledTransform()
-				Dim srdrd As TextReader
+				Dim srctextreader As TextReader
 				Dim doc As XPathDocument
 				Dim wrt As TextWriter
 				Dim sb As StringBuilder
 
-				srdrd = New StringReader(srcxml)
-				Dim srcreader As New XmlTextReader(srdrd)
+				srctextreader = New StringReader(srcxml)
+				Dim srcreader As New XmlTextReader(srctextreader)
 				' With no resolver, the source parse fetches no external DTDs or entities.
 				srcreader.XmlResolver = Nothing
 				doc = New XPathDocument(srcreader)
