@@ -1,7 +1,7 @@
 Partial Class ctrlPWPrint
     Inherits PWUtil5.ctrlPWBase
 
-    'UserControl1 overrides dispose to clean up the component list.
+    'ctrlPWPrint overrides dispose to clean up the component list.
     Protected Overrides Sub Dispose(ByVal Disposing As Boolean)
         If Disposing Then
             If Not m_TempFileList Is Nothing Then
